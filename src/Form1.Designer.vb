@@ -107,6 +107,7 @@ Partial Class Form1
         '
         'btnUpdateMetaData
         '
+        Me.btnUpdateMetaData.Enabled = False
         Me.btnUpdateMetaData.Location = New System.Drawing.Point(1213, 274)
         Me.btnUpdateMetaData.Name = "btnUpdateMetaData"
         Me.btnUpdateMetaData.Size = New System.Drawing.Size(118, 23)
@@ -115,6 +116,7 @@ Partial Class Form1
         '
         'btnShowOnMap
         '
+        Me.btnShowOnMap.Enabled = False
         Me.btnShowOnMap.Location = New System.Drawing.Point(1058, 274)
         Me.btnShowOnMap.Name = "btnShowOnMap"
         Me.btnShowOnMap.Size = New System.Drawing.Size(118, 23)
@@ -123,6 +125,7 @@ Partial Class Form1
         '
         'btnShowImageEditor
         '
+        Me.btnShowImageEditor.Enabled = False
         Me.btnShowImageEditor.Location = New System.Drawing.Point(903, 274)
         Me.btnShowImageEditor.Name = "btnShowImageEditor"
         Me.btnShowImageEditor.Size = New System.Drawing.Size(118, 23)

@@ -89,7 +89,7 @@ Public Class Form1
             End If
 
             For Each Directory In directories
-                For Each tag In Directory.Tags
+                For Each tag As MetadataExtractor.Tag In Directory.Tags
                     Console.WriteLine(tag)
                 Next
             Next
@@ -108,7 +108,7 @@ Public Class Form1
                 ' its children.
                 rootnode = TreeList_MetaData.AppendNode(New Object() {Directory.Name}, parentnode)
 
-                For Each tag In Directory.Tags
+                For Each tag As MetadataExtractor.Tag In Directory.Tags
                     Dim nametext As String = ""
                     ' These four names are shortened to match the fields offered by the update
                     ' dialog.
@@ -253,13 +253,17 @@ Public Class Form1
 
     Private Sub PictureEdit1_ImageEditorDialogShowing(sender As Object, e As ImageEditorDialogShowingEventArgs)
         ' Positions 7 and 8 place the two tools among the built-in commands, and must not exceed
-        ' the built-in count or Insert throws. The svgImageCollection1 indices follow the
-        ' designer's Add order, so reordering it changes these icons.
+        ' the built-in count or Insert throws. The preset then goes in at 8, next to the watermark
+        ' tool. The svgImageCollection1 indices follow the designer's Add order, so reordering it
+        ' changes these icons.
         e.Commands.Insert(7, New WatermarkCommand() With {
         .Image = svgImageCollection1(0)
     })
         e.Commands.Insert(8, New FiltersCommand() With {
         .Image = svgImageCollection1(2)
+    })
+        e.Commands.Insert(8, New WatermarkPreset() With {
+        .Image = svgImageCollection1(1)
     })
 
 
