@@ -431,7 +431,7 @@ Namespace DevExpress.XtraTreeList
 
         ''' <summary>Shows the first value; with no parent the node is a top-level one.</summary>
         Public Function AppendNode(values As Object(), parentNode As XtraTreeList.Nodes.TreeListNode) As XtraTreeList.Nodes.TreeListNode
-            Dim node As New XtraTreeList.Nodes.TreeListNode(CStr(values(0))) With {.Tag = values}
+            Dim node As New XtraTreeList.Nodes.TreeListNode(CStr(values(0)))
             If parentNode Is Nothing Then Nodes.Add(node) Else parentNode.Nodes.Add(node)
             Return node
         End Function
