@@ -26,7 +26,7 @@ Public Class FiltersControl
         ' was built yet.
         Select Case ImageComboBoxEdit1.EditValue
             Case "Normal"
-                matrix = New ColorMatrix(New Single()() {New Single(4) {}, New Single(4) {}, New Single(4) {}, New Single(4) {}, New Single(4) {}})
+                matrix = New ColorMatrix()
             Case "Grayscale"
                 ' Row i is the input channel (R, G, B, A, offset) and column j the output. Pure
                 ' red (1,0,0) becomes 0.33 in every channel.
@@ -83,11 +83,10 @@ Public Class FilterOperation
 
     Public Overrides Function Apply(ByVal input As Image) As Image
         ' The result is drawn into a new bitmap, so the input image is left unchanged.
-        Dim outputImage As Image = New Bitmap(input)
-        Using canvas As Graphics = Graphics.FromImage(outputImage)
-            Dim imageAttributes As New ImageAttributes()
+        Dim outputImage As Image = New Bitmap(input.Width, input.Height)
+        Using canvas As Graphics = Graphics.FromImage(outputImage), imageAttributes As New ImageAttributes()
             imageAttributes.SetColorMatrix(Matrix)
-            canvas.DrawImage(outputImage, New Rectangle(0, 0, outputImage.Width, outputImage.Height), 0, 0, outputImage.Width, outputImage.Height, _
+            canvas.DrawImage(input, New Rectangle(0, 0, outputImage.Width, outputImage.Height), 0, 0, outputImage.Width, outputImage.Height, _
                 GraphicsUnit.Pixel, imageAttributes)
         End Using
         Return outputImage

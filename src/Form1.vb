@@ -69,20 +69,20 @@ Public Class Form1
 
     Public Sub GetMetaData(ByVal imagepath As String)
 
-        ' Any failure while reading is swallowed. The tree and the map button then keep whatever
-        ' state they had reached.
+        ' A failure while reading clears the tree and disables the map button, so no data or
+        ' location of the previous file stays shown.
         Try
 
             Dim directories As IReadOnlyList(Of MetadataExtractor.Directory) = ImageMetadataReader.ReadMetadata(imagepath)
             Dim gps As GpsDirectory = directories.OfType(Of GpsDirectory)().FirstOrDefault()
 
-            If gps IsNot Nothing Then
-                ' mapURL keeps its last value when a later file has no GPS directory. Only the
+            If gps IsNot Nothing AndAlso gps.GetGeoLocation() IsNot Nothing Then
+                ' mapURL keeps its last value when a later file has no GPS position. Only the
                 ' disabled button stops that stale location being opened.
                 latitude = gps.GetGeoLocation().Latitude
                 longitude = gps.GetGeoLocation().Longitude
                 ' For example, latitude 51.5 and longitude -0.12 give "...query=51.5,-0.12".
-                mapURL = "https://www.google.com/maps/search/?api=1&query=" & latitude & "," & longitude
+                mapURL = "https://www.google.com/maps/search/?api=1&query=" & Convert.ToString(latitude, Globalization.CultureInfo.InvariantCulture) & "," & Convert.ToString(longitude, Globalization.CultureInfo.InvariantCulture)
                 btnShowOnMap.Enabled = True
             Else
                 btnShowOnMap.Enabled = False
@@ -132,7 +132,8 @@ Public Class Form1
             TreeList_MetaData.ExpandAll()
 
         Catch ex As Exception
-
+            TreeList_MetaData.ClearNodes()
+            btnShowOnMap.Enabled = False
         End Try
 
     End Sub
@@ -140,7 +141,14 @@ Public Class Form1
     Private Sub btnUpdateDetails_Click(sender As Object, e As EventArgs) Handles btnUpdateMetaData.Click
         If currentlyselectedfilename IsNot Nothing Then
 
-            Dim exifImage As ImageFile = ImageFile.FromFile(currentlyselectedfilename)
+            Dim exifImage As ImageFile
+            Try
+                exifImage = ImageFile.FromFile(currentlyselectedfilename)
+            Catch ex As Exception
+                ' A listed type that the EXIF writer can't open, such as a raw or video file.
+                MessageBox.Show(Me, ex.Message, "Update Details")
+                Exit Sub
+            End Try
 
             Dim copyright As String = ""
             Dim title As String = ""
@@ -272,8 +280,13 @@ Public Class Form1
 
     Private Sub PictureEdit1_ImageEditorDialogClosed(sender As Object, e As ImageEditorDialogClosedEventArgs) Handles PictureEdit1.ImageEditorDialogClosed
         If e.IsImageModified Then
-            ' Writes over the file most recently selected with a listed extension.
-            e.Image.Save(currentlyselectedfilename)
+            ' Writes over the file most recently selected with a listed extension, in the file's own
+            ' format.
+            Dim format As Imaging.ImageFormat
+            Using original As Image = Image.FromFile(currentlyselectedfilename)
+                format = original.RawFormat
+            End Using
+            e.Image.Save(currentlyselectedfilename, format)
         End If
     End Sub
 End Class

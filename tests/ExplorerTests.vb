@@ -69,8 +69,12 @@ Public Class ExplorerTests
     Public Sub SelectingAPictureShowsItsPreviewMetadataAndGpsPosition()
         Dim folderPath = Folder("gps.jpg")
         SaveBitmap(Path.Combine(folderPath, "plain.JPG"), 8, 8)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Using form = Open(folderPath)
+            ' A comma as the decimal separator must not reach the map query.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
             Dim preview = SelectFile(form, "gps.jpg")
+            Threading.Thread.CurrentThread.CurrentCulture = culture
             Assert.NotNull(preview.Image)
             Assert.Equal("gps.jpg", preview.Properties.Caption.Text)
             Assert.Contains("Title: Harbour", MetadataOf(form, "Exif IFD0"))
@@ -103,6 +107,7 @@ Public Class ExplorerTests
     <Fact>
     Public Sub UpdateDetailsWritesTheChangedFieldsOnOkOnly()
         Dim file = Path.Combine(Folder("gps.jpg"), "gps.jpg")
+        IO.File.WriteAllText(Path.Combine(Path.GetDirectoryName(file), "clip.wav"), "not a picture")
         Using form = Open(Path.GetDirectoryName(file))
             SelectFile(form, "gps.jpg")
             Dim before = IO.File.ReadAllBytes(file)
@@ -125,6 +130,12 @@ Public Class ExplorerTests
             Assert.Contains("Title: Quay", MetadataOf(form, "Exif IFD0"))
             Assert.Contains("Subject: Boats", MetadataOf(form, "Exif IFD0"))
             Assert.Contains("GPS", Named(Of TreeView)(form, "TreeList_MetaData").Nodes.Cast(Of TreeNode)().Select(Function(node) node.Text))
+
+            ' A listed type that the EXIF writer can't open gives a message, not a crash.
+            SelectFile(form, "clip.wav")
+            Dim message As String = Nothing
+            WithDialog("Update Details", Sub() Click(form, "Update Details"), Sub(dialog) message = dialog.Text)
+            Assert.NotNull(message)
         End Using
     End Sub
 
@@ -151,6 +162,7 @@ Public Class ExplorerTests
                        End Sub)
             Using saved As New Bitmap(file)
                 Assert.Equal(New Size(48, 64), saved.Size)
+                Assert.Equal(Imaging.ImageFormat.Jpeg, saved.RawFormat)
             End Using
             Assert.Equal(New Size(48, 64), preview.Image.Size)
         End Using
