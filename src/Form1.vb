@@ -98,8 +98,6 @@ Public Class Form1
             Dim rootnode As DevExpress.XtraTreeList.Nodes.TreeListNode
             ' Cleared first so nodes from the previous file do not accumulate.
             TreeList_MetaData.ClearNodes()
-            rootnode = Nothing
-            parentnode = Nothing
 
             ' Get the Tag Node List
             For Each Directory In directories
